@@ -510,14 +510,14 @@ Public Class GeckoFX_Web
 
             ' A negative Flags value changes nothing, and the default window creation goes ahead.
             ' Otherwise the request is cancelled and the URL opens either in this tab or in a new
-            ' GeckoFX_Web_New window.
+            ' GeckoFX_Web window.
             If e.Flags < 0 Then
             ElseIf Not DETECT_EXT(e.Uri.ToString) Then
                 e.Cancel = True
                 GeckoWebBrowser1.Navigate(e.Uri.ToString)
             Else
                 e.Cancel = True
-                Dim new_ As New GeckoFX_Web_New
+                Dim new_ As New GeckoFX_Web
                 ' Integer division centres the popup. For example, a 1920 × 1040 working area and
                 ' an 800 × 600 form give (560, 220).
                 new_.Location = New Point((My.Computer.Screen.WorkingArea.Width - new_.Width) \ 2, _

@@ -1,0 +1,3 @@
+''' <summary>The cache-cleaning window that DELETE_CACHE drives.</summary>
+Public Class frmLOADING
+End Class
