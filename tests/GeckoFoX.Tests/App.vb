@@ -53,12 +53,69 @@ Friend Module App
     Private Sub Start()
         Directory.CreateDirectory(Folder)
         Directory.SetCurrentDirectory(Folder)
+        GetType(GeckoFX).Assembly.GetType("GeckoFoX.My.Resources.Resources").GetField("resourceMan", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, New NamingResources)
         Dim application As New Global.GeckoFoX.My.MyApplication
         Dim startup As New StartupEventArgs(New ReadOnlyCollection(Of String)(New String() {}))
         GetType(Global.GeckoFoX.My.MyApplication).GetMethod("OnStartup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(application, {startup})
         GetType(Global.GeckoFoX.My.MyApplication).GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(application, Nothing)
         MainForm.Show()
         WaitFor(Function() Tabs().Count > 0)
+    End Sub
+
+    ''' <summary>The program's resources, with each image tagged with its name so that a test can tell them apart.</summary>
+    Private Class NamingResources
+        Inherits Resources.ResourceManager
+
+        Public Sub New()
+            MyBase.New("GeckoFoX.Resources", GetType(GeckoFX).Assembly)
+        End Sub
+
+        Public Overrides Function GetObject(name As String, culture As Globalization.CultureInfo) As Object
+            Dim value As Object = MyBase.GetObject(name, culture)
+            If TypeOf value Is Image Then CType(value, Image).Tag = name
+            Return value
+        End Function
+    End Class
+
+    ''' <summary>The name of the program's resource that the image came from.</summary>
+    Public Function Named(image As Image) As String
+        Return CStr(image?.Tag)
+    End Function
+
+    ''' <summary>The text that the tab's page shows.</summary>
+    Public Function PageText(web As GeckoFX_Web) As String
+        Return web.GeckoWebBrowser1.Controls(0).Text
+    End Function
+
+    ''' <summary>Loads the address from the address box, as Enter there does, and waits for the page.</summary>
+    Public Sub Go(web As GeckoFX_Web, address As String)
+        web.ToolStripComboBox1.Text = address
+        Dim done As Boolean = False
+        Dim completed As EventHandler = Sub() done = True
+        AddHandler web.GeckoWebBrowser1.DocumentCompleted, completed
+        Invoke(web.ToolStripComboBox1, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        WaitFor(Function() done)
+        RemoveHandler web.GeckoWebBrowser1.DocumentCompleted, completed
+    End Sub
+
+    ''' <summary>Cancels each load that leaves this machine, and lists the addresses asked for.</summary>
+    Public Function KeepLocal(web As GeckoFX_Web) As List(Of String)
+        Dim asked As New List(Of String)
+        AddHandler web.GeckoWebBrowser1.Navigating,
+            Sub(sender As Object, e As Gecko.GeckoNavigatingEventArgs)
+                asked.Add(e.Uri.AbsoluteUri)
+                If e.Uri.Scheme.StartsWith("http") AndAlso Not e.Uri.IsLoopback Then e.Cancel = True
+            End Sub
+        Return asked
+    End Function
+
+    ''' <summary>Pumps messages for a while, for what must not happen.</summary>
+    Public Sub Pump(milliseconds As Integer)
+        Dim until As Date = Date.Now.AddMilliseconds(milliseconds)
+        Do While Date.Now < until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
     End Sub
 
     ''' <summary>The tabs, in the order they were added.</summary>
