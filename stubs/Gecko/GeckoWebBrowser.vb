@@ -378,7 +378,7 @@ Namespace Gecko
                                              .Address = Absolute(If(Attribute(m, "src"), ""))})
                     text.Append(label)
                 ElseIf name = "body" Then
-                    editable = Attribute(m, "contenteditable") IsNot Nothing
+                    editable = editable OrElse Attribute(m, "contenteditable") IsNot Nothing
                 End If
             Next
             View.ReadOnly = Not editable

@@ -98,6 +98,18 @@ Friend Module App
         RemoveHandler web.GeckoWebBrowser1.DocumentCompleted, completed
     End Sub
 
+    ''' <summary>Clicks the page view on the text, as the mouse does, and hands back the context menu that a right click shows.</summary>
+    Public Function ClickOn(web As GeckoFX_Web, text As String, button As MouseButtons) As ContextMenuStrip
+        Dim view As Control = web.GeckoWebBrowser1.Controls(0)
+        Dim at As Point = CType(view, TextBox).GetPositionFromCharIndex(view.Text.IndexOf(text) + 1)
+        Dim menu As ContextMenuStrip = Nothing
+        Dim shown As EventHandler = Sub() menu = If(web.GeckoWebBrowser1.ContextMenuStrip, menu)
+        AddHandler web.GeckoWebBrowser1.ContextMenuStripChanged, shown
+        Invoke(view, "OnMouseUp", New MouseEventArgs(button, 1, at.X + 1, at.Y + 2, 0))
+        RemoveHandler web.GeckoWebBrowser1.ContextMenuStripChanged, shown
+        Return menu
+    End Function
+
     ''' <summary>Cancels each load that leaves this machine, and lists the addresses asked for.</summary>
     Public Function KeepLocal(web As GeckoFX_Web) As List(Of String)
         Dim asked As New List(Of String)

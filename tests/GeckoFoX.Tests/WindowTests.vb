@@ -45,12 +45,16 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub AltShowsAndHidesTheMenuBarFromTheFormAndTheToolStrip()
+    Public Sub AltShowsAndHidesTheMenuBarFromTheFormTheToolStripAndThePage()
         Run(Sub() WithTab(Sub(web)
                               Dim alt As New KeyEventArgs(Keys.Menu Or Keys.Alt)
                               Invoke(web, "OnKeyDown", alt)
                               Assert.True(web.MenuStrip1.Visible)
                               Invoke(web.ToolStrip1, "OnKeyDown", alt)
+                              Assert.False(web.MenuStrip1.Visible)
+                              Invoke(web.GeckoWebBrowser1.Controls(0), "OnKeyDown", alt)
+                              Assert.True(web.MenuStrip1.Visible)
+                              Invoke(web.GeckoWebBrowser1.Controls(0), "OnKeyDown", alt)
                               Assert.False(web.MenuStrip1.Visible)
                               Invoke(web, "OnKeyDown", New KeyEventArgs(Keys.A))
                               Assert.False(web.MenuStrip1.Visible)
