@@ -34,6 +34,7 @@ Public Class GeckoFX_Web
                 End If
             Next
 
+            RemoveHandler LauncherDialog.Download, AddressOf LauncherDialog_Download
             'Free COM object on UI thread
             Gecko.Xpcom.FreeComObject(GeckoWebBrowser1)
         Catch ex As Exception
@@ -72,7 +73,7 @@ Public Class GeckoFX_Web
         ' With Gecko's menu off, ShowContextMenu builds the only right-click menu.
         GeckoWebBrowser1.NoDefaultContextMenu = True
         ' LauncherDialog.Download is reached through the type name, so it is a shared event. Each
-        ' tab that loads adds one more handler, and every download reaches all of them.
+        ' tab that loads adds one more handler until it closes, and every download reaches all of them.
         AddHandler LauncherDialog.Download, AddressOf LauncherDialog_Download
         AddHandler GeckoWebBrowser1.ShowContextMenu, AddressOf GeckoWebBrowser1_ShowContextMenu
         AddHandler GeckoWebBrowser1.SecurityStateChanged, AddressOf GeckoSecurity

@@ -72,7 +72,7 @@ Friend Class TestServer
                     stream = ssl
                 End If
                 Dim reader As New StreamReader(stream, Encoding.ASCII)
-                Dim path As String = reader.ReadLine().Split(" "c)(1)
+                Dim path As String = reader.ReadLine().Split(" "c, "?"c)(1)
                 Do While reader.ReadLine() <> ""
                 Loop
                 Requests.Enqueue(path)
