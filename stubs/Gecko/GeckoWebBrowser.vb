@@ -199,7 +199,7 @@ Namespace Gecko
                 If nss.Handled Then Return
                 ShowErrorPage(ex.Address)
                 Return
-            Catch ex As Exception When TypeOf ex Is WebException OrElse TypeOf ex Is IOException
+            Catch ex As Exception
                 ShowErrorPage(load.Address)
                 Return
             End Try
