@@ -149,13 +149,14 @@ Namespace Gecko
             url = If(url, "").Trim()
             If url = "" Then
                 Queued = Nothing
-            ElseIf File.Exists(url) Then
-                Queue(New PendingLoad With {.Address = New Uri(Path.GetFullPath(url)), .Referrer = referrer})
-            ElseIf Regex.IsMatch(url, "^[a-zA-Z][a-zA-Z0-9+.-]*:(?!\d)") Then
-                Queue(New PendingLoad With {.Address = New Uri(url), .Referrer = referrer})
-            Else
-                Queue(New PendingLoad With {.Address = New Uri("http://" & url), .Referrer = referrer})
+                Return
             End If
+            If File.Exists(url) Then
+                url = Path.GetFullPath(url)
+            ElseIf Not Regex.IsMatch(url, "^[a-zA-Z][a-zA-Z0-9+.-]*:(?!\d)") Then
+                url = "http://" & url
+            End If
+            Queue(New PendingLoad With {.Address = New Uri(url), .Referrer = referrer})
         End Sub
 
         Public Sub [Stop]()
