@@ -142,7 +142,7 @@ Public Class GeckoFX_Web
         GeckoFX.TabControl1.TabPages.Add(new_)
         ' The link reaches the new tab through the clipboard. CopyLinkLocation writes it, then it
         ' is read back, so the user's clipboard content is replaced.
-        new_.GeckoWebBrowser1.Navigate(My.Computer.Clipboard.GetText(GeckoWebBrowser1.Paste), GeckoLoadFlags.IsLink, GeckoWebBrowser1.ReferrerUrl.AbsoluteUri, Nothing)
+        new_.GeckoWebBrowser1.Navigate(My.Computer.Clipboard.GetText(), GeckoLoadFlags.IsLink, GeckoWebBrowser1.ReferrerUrl.AbsoluteUri, Nothing)
         new_ = Nothing
     End Sub
 
@@ -190,6 +190,7 @@ Public Class GeckoFX_Web
             ' The page is blanked before reloading the address text. The same applies to
             ' ToolStripButton3.
             elem.InnerHtml = ""
+            PAGE_ERROR = False
             GeckoWebBrowser1.Navigate(ToolStripComboBox1.Text)
         End If
     End Sub
@@ -299,6 +300,7 @@ Public Class GeckoFX_Web
         If Not String.IsNullOrEmpty(ToolStripComboBox1.Text) Then
             Dim elem As GeckoHtmlElement = CType(CType(GeckoWebBrowser1.Document, GeckoDomDocument).DocumentElement, GeckoHtmlElement)
             elem.InnerHtml = ""
+            PAGE_ERROR = False
             GeckoWebBrowser1.Navigate(ToolStripComboBox1.Text)
         End If
     End Sub
@@ -308,7 +310,7 @@ Public Class GeckoFX_Web
                                              GeckoHtmlElement)
         elem.InnerHtml = "<BR> Sorry! Navigation was cancelled by user.<BR>"
         ' After Stop, this flag blocks all further loads until PAGE_ERROR is cleared by the
-        ' address bar, Go or a history menu.
+        ' address bar, Go, Reload, a search or a history menu.
         PAGE_ERROR = True
         GeckoWebBrowser1.Navigate(Nothing, GeckoLoadFlags.StopContent)
     End Sub
@@ -346,10 +348,9 @@ Public Class GeckoFX_Web
         Handles ToolStripMenuItem1.Click
         Dim new_ As New GeckoFX_Web
         GeckoFX.TabControl1.TabPages.Add(new_)
-        ToolStripComboBox1.Text = "about:blank"
-        ' This acts on this tab, not the new one. The address box here is set to about:blank and
-        ' the load here is stopped.
-        GeckoWebBrowser1.Navigate(Nothing, GeckoLoadFlags.StopContent)
+        ' The new tab's address box is set to about:blank and its load is stopped.
+        new_.ToolStripComboBox1.Text = "about:blank"
+        new_.GeckoWebBrowser1.Navigate(Nothing, GeckoLoadFlags.StopContent)
     End Sub
     'Select local HTML file
     Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
@@ -379,8 +380,7 @@ Public Class GeckoFX_Web
         sfd.Filter = "HTML File (*.html)|*.html"
         sfd.Title = "GeckoFox Browser : Save Web Page"
         sfd.FileName = GeckoWebBrowser1.DocumentTitle
-        sfd.ShowDialog()
-        If Not String.IsNullOrEmpty(sfd.FileName) Then
+        If sfd.ShowDialog() = DialogResult.OK AndAlso Not String.IsNullOrEmpty(sfd.FileName) Then
             GeckoWebBrowser1.SaveDocument(sfd.FileName)
             MsgBox("File Saved to " & sfd.FileName, MsgBoxStyle.Information, "Success")
         End If
@@ -432,6 +432,7 @@ Public Class GeckoFX_Web
             ' search URL.
             GeckoWebBrowser1.Navigate(Nothing, GeckoLoadFlags.StopContent)
 
+            PAGE_ERROR = False
             ToolStripComboBox1.Text = url
             GeckoWebBrowser1.Navigate(url)
         End If
@@ -593,7 +594,7 @@ Public Class GeckoFX_Web
                 "5) Remote server / Website error.<BR>" & vbNewLine & vbNewLine & _
                 "<BR> Today is: " & Date.Now().ToString("F")
             ' From here on, Navigating cancels every load until the user navigates from the
-            ' address bar, Go or a history menu.
+            ' address bar, Go, Reload, a search or a history menu.
             PAGE_ERROR = e.IsErrorPage
             elem.InnerHtml = err_report
         Else
@@ -614,7 +615,7 @@ Public Class GeckoFX_Web
 
     Private Sub GeckoSecurity(sender As Object, e As Object)
         Try
-            If ToolStripComboBox1.Text.StartsWith("https://") Then
+            If ToolStripComboBox1.Text.StartsWith("https://") And GeckoWebBrowser1.SecurityState = GeckoSecurityState.Secure Then
                 TSecurity.Image = My.Resources.Safe
             Else
                 Select Case GeckoWebBrowser1.SecurityState
@@ -636,8 +637,8 @@ Public Class GeckoFX_Web
     Private Sub GeckoWebBrowser1_Navigating(ByVal sender As Object, ByVal e As GeckoNavigatingEventArgs) _
         Handles GeckoWebBrowser1.Navigating
         ' While PAGE_ERROR is True, every navigation in this tab is cancelled, link clicks
-        ' included. Stop and error pages set it. Only address-bar Enter, Go and the history menu
-        ' clicks clear it.
+        ' included. Stop and error pages set it. Only address-bar Enter, Go, Reload, a search and
+        ' the history menu clicks clear it.
         e.Cancel = PAGE_ERROR
         ' Button1 shows _131 while loading. DocumentCompleted sets it back to arrow_right_double.
         Button1.Image = My.Resources._131
@@ -937,9 +938,11 @@ Public Class GeckoFX_Web
             Dim print_header As String = GeckoWebBrowser1.DomDocument.Title & " - Print Preview Only"
             e.Graphics.DrawString(print_header, text_font, Brushes.Blue, 5, 2)
             Print_Area_Bmp.Dispose()
+            frmImage.Dispose()
             PrintPre.Dispose()
             e.HasMorePages = False
         Catch ex As Exception
+            MsgBox(String.Format("Print failed: {0}", ex.Message))
         End Try
     End Sub
 

@@ -110,11 +110,12 @@ Friend Module App
         Return menu
     End Function
 
-    ''' <summary>Cancels each load that leaves this machine, and lists the addresses asked for.</summary>
+    ''' <summary>Cancels each load that leaves this machine, and lists the addresses that the program lets through.</summary>
     Public Function KeepLocal(web As GeckoFX_Web) As List(Of String)
         Dim asked As New List(Of String)
         AddHandler web.GeckoWebBrowser1.Navigating,
             Sub(sender As Object, e As Gecko.GeckoNavigatingEventArgs)
+                If e.Cancel Then Return
                 asked.Add(e.Uri.AbsoluteUri)
                 If e.Uri.Scheme.StartsWith("http") AndAlso Not e.Uri.IsLoopback Then e.Cancel = True
             End Sub

@@ -57,6 +57,16 @@ Public Class ContextTests
                                   menu.Items(2).PerformClick()
                                   Assert.True(Clipboard.ContainsImage())
                                   menu.Close()
+                                  web.GeckoWebBrowser1.Document.DocumentElement.InnerHtml = "<body contenteditable><a href=""/two"">linked</a></body>"
+                                  menu = ClickOn(web, "linked", MouseButtons.Right)
+                                  menu.Items(0).PerformClick()
+                                  menu.Close()
+                                  added = Tabs().Last()
+                                  Try
+                                      WaitFor(Function() added.Text = "Two")
+                                  Finally
+                                      added.Close()
+                                  End Try
                               End Sub))
         End Using
     End Sub

@@ -47,13 +47,15 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub ReloadAndRefreshLoadTheAddressAgain()
+    Public Sub ReloadAndRefreshLoadTheAddressAgainEvenAfterStop()
         Using server As New TestServer
             server.Add("/one", Page("One"))
             Run(Sub() WithTab(Sub(web)
                                   Go(web, server.Address & "/one")
+                                  Invoke(web, "ToolStripButton2_Click", Nothing, EventArgs.Empty)
                                   Invoke(web, "ToolStripButton3_Click", Nothing, EventArgs.Empty)
                                   WaitFor(Function() server.Count("/one") = 2 AndAlso web.Text = "One")
+                                  Invoke(web, "ToolStripButton2_Click", Nothing, EventArgs.Empty)
                                   Invoke(web, "web_refresh", Nothing, Nothing)
                                   WaitFor(Function() server.Count("/one") = 3 AndAlso web.Text = "One")
                               End Sub))
@@ -61,9 +63,10 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub SearchGoesToTheChosenEngineWithTheWordsEscaped()
+    Public Sub SearchGoesToTheChosenEngineWithTheWordsEscapedEvenAfterStop()
         Run(Sub() WithTab(Sub(web)
                               Dim asked As List(Of String) = KeepLocal(web)
+                              Invoke(web, "ToolStripButton2_Click", Nothing, EventArgs.Empty)
                               web.ToolStripComboBox2.Text = "vb net&more"
                               Invoke(web.ToolStripComboBox2, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                               WaitFor(Function() asked.Count = 1)
@@ -131,15 +134,18 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub SaveAsWritesThePageAndNamesTheFile()
+    Public Sub SaveAsWritesThePageAndNamesTheFileAndCancelSavesNothing()
         Dim file As String = Path.Combine(Folder, "saved.html")
         Using server As New TestServer
             server.Add("/one", Page("One", "kept"))
             Run(Sub() WithTab(Sub(web)
                                   Go(web, server.Address & "/one")
                                   Dim message As String = Nothing
-                                  AnswerFileDialog(file)
                                   AnswerMessage("OK", Sub(text) message = text)
+                                  WhenOpen(Function(f) f.GetType().Name = "DialogForm", Sub(f) Press(f, "Cancel"))
+                                  web.ToolStripMenuItem4.PerformClick()
+                                  Assert.Null(message)
+                                  AnswerFileDialog(file)
                                   web.ToolStripMenuItem4.PerformClick()
                                   Assert.Equal(Page("One", "kept"), IO.File.ReadAllText(file))
                                   Assert.Equal("File Saved to " & file, message)
@@ -187,7 +193,7 @@ Public Class PageTests
                                   web.ToolStripComboBox1.Text = secure.Address & "/one"
                                   web.Button1.PerformClick()
                                   WaitFor(Function() web.Text = "Secure")
-                                  Assert.Equal("Safe", Named(web.TSecurity.Image))
+                                  Assert.Equal("Unsafe", Named(web.TSecurity.Image))
                               End Sub))
         End Using
     End Sub

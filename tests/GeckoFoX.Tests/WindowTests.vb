@@ -13,7 +13,7 @@ Public Class WindowTests
     End Sub
 
     <Fact>
-    Public Sub FileNewTabAddsATabAndBlanksTheAddressOfTheCurrentOne()
+    Public Sub FileNewTabAddsATabWithABlankAddress()
         Run(Sub() WithTab(Sub(web)
                               web.ToolStripComboBox1.Text = "http://example.invalid/"
                               web.ToolStripMenuItem1.PerformClick()
@@ -21,7 +21,8 @@ Public Class WindowTests
                               Try
                                   Assert.Equal(3, MainForm.TabControl1.TabPages.Count)
                                   Assert.NotSame(web, added)
-                                  Assert.Equal("about:blank", web.ToolStripComboBox1.Text)
+                                  Assert.Equal("http://example.invalid/", web.ToolStripComboBox1.Text)
+                                  Assert.Equal("about:blank", added.ToolStripComboBox1.Text)
                               Finally
                                   added.Close()
                               End Try
