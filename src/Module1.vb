@@ -97,9 +97,9 @@ Module Module1
             Xpcom.ProfileDirectory = User_Profile
             Xpcom.Initialize(xrPath)
 
-            ' Directory.Delete throws when Temp_PDF is absent, and the Catch then returns
-            ' String.Empty. By that point Xpcom has already been given the profile.
-            Directory.Delete(User_Profile & "\Temp_PDF", True)
+            ' An earlier Temp_PDF is deleted with its files. By that point Xpcom has already been
+            ' given the profile.
+            If Directory.Exists(User_Profile & "\Temp_PDF") Then Directory.Delete(User_Profile & "\Temp_PDF", True)
 
             Return User_Profile
 
@@ -187,7 +187,7 @@ Module Module1
 
     Public Function Format_File_Size(ByVal Size As Long, ByVal intSelect As Integer) As String
 
-        ' Integer division truncates, e.g. 5000 gives "Dn:4B" and 2097152 gives "Dn:2,048B". An
+        ' Integer division truncates, e.g. 5000 gives "Dn:4KB" and 2097152 gives "Dn:2,048KB". An
         ' intSelect other than 0 or 1 returns "0 Bytes".
         Dim KILOBYTE As Integer = 1024
         Dim FILE_SIZE As String = "0 Bytes"
@@ -197,10 +197,10 @@ Module Module1
             Select Case intSelect
 
                 Case 0
-                    FILE_SIZE = "Dn:" & (Size \ KILOBYTE).ToString("n0") & "B"
+                    FILE_SIZE = "Dn:" & (Size \ KILOBYTE).ToString("n0") & "KB"
 
                 Case 1
-                    FILE_SIZE = "Up:" & (Size \ KILOBYTE).ToString("n0") & "B"
+                    FILE_SIZE = "Up:" & (Size \ KILOBYTE).ToString("n0") & "KB"
 
             End Select
 
@@ -245,7 +245,7 @@ Module Module1
         End If
 
         ' Add the first character
-        htmlOut &= Box.Text.Substring(0, 1)
+        htmlOut &= System.Security.SecurityElement.Escape(Box.Text.Substring(0, 1))
 
         Dim i As Int32
         ' i is 1-based for Mid, while Select takes the 0-based index i - 1.
@@ -285,7 +285,7 @@ Module Module1
             End If
 
             ' Add the next character
-            htmlOut &= Mid$(Box.Text, i, 1)
+            htmlOut &= System.Security.SecurityElement.Escape(Mid$(Box.Text, i, 1))
 
             ' Update the current formatting attributes
             currentColor = Box.SelectionColor.ToKnownColor().ToString()
@@ -425,8 +425,9 @@ Module Module1
             REMOVE_TRAILING_ADDRESS = url
             LCTN = REMOVE_TRAILING_ADDRESS.LastIndexOf(DELIM)
             ' LastIndexOf is 0-based and Mid is 1-based, so the result keeps the delimiter. For
-            ' example, "a/b/c" with "/" gives LCTN 3 and returns "/c".
-            REMOVE_TRAILING_ADDRESS = Mid(REMOVE_TRAILING_ADDRESS, LCTN + 1, (Len(REMOVE_TRAILING_ADDRESS) - LCTN) + 1)
+            ' example, "a/b/c" with "/" gives LCTN 3 and returns "/c". Without the delimiter the
+            ' url is returned whole.
+            If LCTN >= 0 Then REMOVE_TRAILING_ADDRESS = Mid(REMOVE_TRAILING_ADDRESS, LCTN + 1, (Len(REMOVE_TRAILING_ADDRESS) - LCTN) + 1)
 
         End If
     End Function
@@ -436,9 +437,8 @@ Module Module1
 
         TRIM_DNS_HOST = S_WEB
         If LCase(S_WEB).Contains(LCase(S_COMPARE_DNS)) Then
-            ' The check above ignores case, but Replace is binary, so only exact-case occurrences
-            ' are removed.
-            TRIM_DNS_HOST = Replace(S_WEB, S_COMPARE_DNS, "", 1, -1, CompareMethod.Binary)
+            ' The check above ignores case, and so does Replace.
+            TRIM_DNS_HOST = Replace(S_WEB, S_COMPARE_DNS, "", 1, -1, CompareMethod.Text)
         End If
 
     End Function

@@ -87,8 +87,8 @@ Public Class DownloadTests
 
     <Fact>
     Public Sub FormatFileSizeCountsWholeKilobytesDownOrUp()
-        Assert.Equal("Dn:4B", Format_File_Size(5000, 0))
-        Assert.Equal("Up:2,048B", Format_File_Size(2097152, 1))
+        Assert.Equal("Dn:4KB", Format_File_Size(5000, 0))
+        Assert.Equal("Up:2,048KB", Format_File_Size(2097152, 1))
         Assert.Equal("0 Bytes", Format_File_Size(5000, 2))
     End Sub
 End Class
