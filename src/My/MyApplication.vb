@@ -26,10 +26,11 @@ Namespace My
                 Gecko.GeckoPreferences.Default("browser.preferences.inContent") = True
                 Gecko.GeckoPreferences.Default("extensions.blocklist.enabled") = True
             Catch ex As Exception
-
+                ' The engine did not start: the error is shown and the main form is not opened.
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "GeckoFoX")
+                Return False
             End Try
 
-            ' Returning True opens the main form even when any step above threw.
             Return True
         End Function
 
