@@ -40,17 +40,22 @@ Public Class ContextTests
     Public Sub ContextMenuOpensAndCopiesLinksAndImages()
         Using server As TestServer = Serve()
             Run(Sub() WithTab(Sub(web)
+                                  Dim opensTwoInANewTab As Action(Of ContextMenuStrip) =
+                                      Sub(linkMenu)
+                                          linkMenu.Items(0).PerformClick()
+                                          linkMenu.Close()
+                                          Dim added As GeckoFX_Web = Tabs().Last()
+                                          Try
+                                              WaitFor(Function() added.Text = "Two")
+                                          Finally
+                                              added.Close()
+                                          End Try
+                                      End Sub
                                   Go(web, server.Address & "/links")
                                   Dim menu As ContextMenuStrip = ClickOn(web, "linked", MouseButtons.Right)
                                   menu.Items(4).PerformClick()
                                   Assert.Equal(server.Address & "/two", Clipboard.GetText())
-                                  menu.Items(0).PerformClick()
-                                  Dim added As GeckoFX_Web = Tabs().Last()
-                                  Try
-                                      WaitFor(Function() added.Text = "Two")
-                                  Finally
-                                      added.Close()
-                                  End Try
+                                  opensTwoInANewTab(menu)
                                   menu = ClickOn(web, "pic", MouseButtons.Right)
                                   menu.Items(3).PerformClick()
                                   Assert.Equal(server.Address & "/pic.png", Clipboard.GetText())
@@ -58,15 +63,7 @@ Public Class ContextTests
                                   Assert.True(Clipboard.ContainsImage())
                                   menu.Close()
                                   web.GeckoWebBrowser1.Document.DocumentElement.InnerHtml = "<body contenteditable><a href=""/two"">linked</a></body>"
-                                  menu = ClickOn(web, "linked", MouseButtons.Right)
-                                  menu.Items(0).PerformClick()
-                                  menu.Close()
-                                  added = Tabs().Last()
-                                  Try
-                                      WaitFor(Function() added.Text = "Two")
-                                  Finally
-                                      added.Close()
-                                  End Try
+                                  opensTwoInANewTab(ClickOn(web, "linked", MouseButtons.Right))
                               End Sub))
         End Using
     End Sub
