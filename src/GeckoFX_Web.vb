@@ -97,7 +97,7 @@ Public Class GeckoFX_Web
         ForwardHistory = False
         ' The document element is taken before the Try, so the Finally block writes into the page
         ' shown when Clear History was chosen.
-        Dim Dispose As Gecko.GeckoHtmlElement = CType(GeckoWebBrowser1.DomDocument.DocumentElement, GeckoHtmlElement)
+        Dim Dispose As GeckoHtmlElement = GeckoWebBrowser1.DomDocument.DocumentElement
         Try
             If GeckoWebBrowser1.History.Count > 0 Then
                 'Purge if only history is > 0
@@ -131,7 +131,7 @@ Public Class GeckoFX_Web
         CertOverrideService.RememberRecentBadCert(e.Uri)
         Dim constUrl As Uri = GeckoWebBrowser1.Url
         ' The reload passes the current URL as referrer when there is one, and Nothing otherwise.
-        GeckoWebBrowser1.Navigate(e.Uri.AbsoluteUri, GeckoLoadFlags.FirstLoad, CType(IIf(Not constUrl Is Nothing, constUrl.AbsoluteUri, Nothing), String), Nothing)
+        GeckoWebBrowser1.Navigate(e.Uri.AbsoluteUri, GeckoLoadFlags.FirstLoad, IIf(Not constUrl Is Nothing, constUrl.AbsoluteUri, Nothing), Nothing)
         e.Handled = True
     End Sub
 
@@ -186,7 +186,7 @@ Public Class GeckoFX_Web
     End Sub
     Private Sub web_refresh(sender As Object, e As Object)
         If Not String.IsNullOrEmpty(ToolStripComboBox1.Text) Then
-            Dim elem As GeckoHtmlElement = CType(CType(GeckoWebBrowser1.Document, GeckoDomDocument).DocumentElement, GeckoHtmlElement)
+            Dim elem As GeckoHtmlElement = GeckoWebBrowser1.Document.DocumentElement
             ' The page is blanked before reloading the address text. The same applies to
             ' ToolStripButton3.
             elem.InnerHtml = ""
@@ -219,7 +219,7 @@ Public Class GeckoFX_Web
             End If
 
         Catch ex As Exception
-            Dim elem As GeckoHtmlElement = CType(GeckoWebBrowser1.DomDocument.DocumentElement, GeckoHtmlElement)
+            Dim elem As GeckoHtmlElement = GeckoWebBrowser1.DomDocument.DocumentElement
             elem.InnerHtml = "<BR> Sorry webpage not found!<BR>"
         End Try
     End Sub
@@ -298,7 +298,7 @@ Public Class GeckoFX_Web
     'New Refreshed Command
     Private Sub ToolStripButton3_Click(sender As Object, e As System.EventArgs) Handles ToolStripButton3.Click
         If Not String.IsNullOrEmpty(ToolStripComboBox1.Text) Then
-            Dim elem As GeckoHtmlElement = CType(CType(GeckoWebBrowser1.Document, GeckoDomDocument).DocumentElement, GeckoHtmlElement)
+            Dim elem As GeckoHtmlElement = GeckoWebBrowser1.Document.DocumentElement
             elem.InnerHtml = ""
             PAGE_ERROR = False
             GeckoWebBrowser1.Navigate(ToolStripComboBox1.Text)
@@ -306,8 +306,7 @@ Public Class GeckoFX_Web
     End Sub
     'New stop button function - If error occurs during navigating..
     Private Sub ToolStripButton2_Click(sender As Object, e As System.EventArgs) Handles ToolStripButton2.Click
-        Dim elem As GeckoHtmlElement = CType(CType(GeckoWebBrowser1.Document, GeckoDomDocument).DocumentElement, _
-                                             GeckoHtmlElement)
+        Dim elem As GeckoHtmlElement = GeckoWebBrowser1.Document.DocumentElement
         elem.InnerHtml = "<BR> Sorry! Navigation was cancelled by user.<BR>"
         ' After Stop, this flag blocks all further loads until PAGE_ERROR is cleared by the
         ' address bar, Go, Reload, a search or a history menu.
@@ -367,7 +366,7 @@ Public Class GeckoFX_Web
                 GeckoWebBrowser1.Navigate(odd.FileName, GeckoLoadFlags.FromExternal)
             End If
         Catch ex As Exception
-            Throw New Exception(ex.Message.ToString)
+            Throw New Exception(ex.Message)
         End Try
     End Sub
     'save page
@@ -497,7 +496,7 @@ Public Class GeckoFX_Web
             End If
 
         Catch ex As Exception
-            Dim elem As GeckoHtmlElement = CType(GeckoWebBrowser1.DomDocument.DocumentElement, GeckoHtmlElement)
+            Dim elem As GeckoHtmlElement = GeckoWebBrowser1.DomDocument.DocumentElement
             elem.InnerHtml = "<BR> Sorry webpage not found!<BR>"
         End Try
     End Sub
@@ -546,10 +545,10 @@ Public Class GeckoFX_Web
 
         ' Pages whose lowercased URL contains "/docs.google.com/" skip NAV_.
         If Not GeckoWebBrowser1.Url.AbsoluteUri.ToLower.Contains("/docs.google.com/") Then _
-            NAV_(GeckoWebBrowser1.Url.AbsoluteUri.ToString, ToolStripComboBox1, GeckoWebBrowser1)
+            NAV_(GeckoWebBrowser1.Url.AbsoluteUri, ToolStripComboBox1, GeckoWebBrowser1)
 
         ' Stop shows only while the document is not "complete", and Reload is always its opposite.
-        ToolStripButton2.Visible = Not CType(GeckoWebBrowser1.Document, GeckoDomDocument).ReadyState = "complete"
+        ToolStripButton2.Visible = Not GeckoWebBrowser1.Document.ReadyState = "complete"
         ToolStripButton3.Visible = Not ToolStripButton2.Visible
         If Not String.IsNullOrEmpty(GeckoWebBrowser1.DomDocument.Title) Then Me.Text = GeckoWebBrowser1.DomDocument.Title
         Button1.Image = My.Resources.arrow_right_double
@@ -576,13 +575,13 @@ Public Class GeckoFX_Web
 
         Dim new_window As String = ""
 
-        If GeckoWebBrowser1.Url.IsAbsoluteUri Then ToolStripComboBox1.Text = GeckoWebBrowser1.Url.AbsoluteUri.ToString
+        If GeckoWebBrowser1.Url.IsAbsoluteUri Then ToolStripComboBox1.Text = GeckoWebBrowser1.Url.AbsoluteUri
         Me.Text = "Navigating a New Web Address -GeckoFox"
         ' The title ends up as "New Tab" until DocumentCompleted sets a non-empty page title.
         Me.Text = "New Tab"
         If e.IsErrorPage Then
             GeckoWebBrowser1.Navigate("about:blank")
-            Dim elem As GeckoHtmlElement = CType(CType(GeckoWebBrowser1.Document, GeckoDomDocument).DocumentElement, GeckoHtmlElement)
+            Dim elem As GeckoHtmlElement = GeckoWebBrowser1.Document.DocumentElement
             Dim err_report As String = _
                 "<BR>An error occurred while downloading the data from the server. <BR>" & vbNewLine & _
                 "It maybe the cause of the ff: <BR>" & vbNewLine & _
@@ -754,7 +753,7 @@ Public Class GeckoFX_Web
 
         Status.Text = GeckoWebBrowser1.StatusText
         ' The status strip is visible only while the document is still loading.
-        StatusStrip1.Visible = Not CType(GeckoWebBrowser1.Document, GeckoDomDocument).ReadyState = "complete"
+        StatusStrip1.Visible = Not GeckoWebBrowser1.Document.ReadyState = "complete"
     End Sub
 
     Private Sub LauncherDialog_Download(sender As Object, e As LauncherDialogEvent)

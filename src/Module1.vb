@@ -251,7 +251,7 @@ Module Module1
         ' i is 1-based for Mid, while Select takes the 0-based index i - 1.
         For i = 2 To Box.Text.Length
             ' Select the next character and check formatting
-            Box.[Select](i - 1, 1)
+            Box.Select(i - 1, 1)
 
             ' A line feed adds "<br>" and is then appended as the character itself.
             If Box.Text.Substring(i - 1, 1) = Convert.ToChar(10) Then
@@ -306,7 +306,7 @@ Module Module1
         htmlOut &= "</span></html>"
 
         ' On return the whole text is selected, not the selection the caller had.
-        Box.[Select]((CInt(curpos)), CInt(endpos))
+        Box.Select(CInt(curpos), CInt(endpos))
 
         Return htmlOut
     End Function
@@ -691,7 +691,7 @@ Module Module1
                                  ExTent = ".XPS" OrElse
                                  ExTent = ".PDF" Then
 
-            GG = GOOGLE_VIEWER & n_URL.ToString()
+            GG = GOOGLE_VIEWER & n_URL
 
         Else
 
@@ -701,13 +701,13 @@ Module Module1
                 ExTentA = ".PPTX" OrElse
                 ExTentA = ".DOCX" Then
 
-                GG = GOOGLE_VIEWER & n_URL.ToString()
+                GG = GOOGLE_VIEWER & n_URL
             Else
 
                 Dim ExTent2 As String = Right(n_URL.ToUpper(), 3)
                 If ExTent2 = ".AI" OrElse
                          ExTent2 = ".PS" Then
-                    GG = GOOGLE_VIEWER & n_URL.ToString()
+                    GG = GOOGLE_VIEWER & n_URL
                 End If
 
             End If
