@@ -206,7 +206,6 @@ Public Class GeckoFX_Web
     Private Sub ToolStripComboBox1_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) _
         Handles ToolStripComboBox1.KeyDown
         Dim url As String = ToolStripComboBox1.Text
-        Dim url1 As String = url
         PAGE_ERROR = False
         Try
             If e.KeyValue = Keys.Enter Then
@@ -483,7 +482,6 @@ Public Class GeckoFX_Web
 
 
         Dim urlString As String = ToolStripComboBox1.Text
-        Dim ssl_ As String = Microsoft.VisualBasic.Right(urlString, 7)
 
         PAGE_ERROR = False
 
@@ -572,8 +570,6 @@ Public Class GeckoFX_Web
 
     Private Sub GeckoWebBrowser1_Navigated(ByVal sender As Object, ByVal e As GeckoNavigatedEventArgs) _
         Handles GeckoWebBrowser1.Navigated
-
-        Dim new_window As String = ""
 
         If GeckoWebBrowser1.Url.IsAbsoluteUri Then ToolStripComboBox1.Text = GeckoWebBrowser1.Url.AbsoluteUri
         Me.Text = "Navigating a New Web Address -GeckoFox"
@@ -897,28 +893,17 @@ Public Class GeckoFX_Web
             Dim PrintPre As Graphics = Nothing
             ' Each PreparePrintDocument call builds a new PrintDocument. Only its default page
             ' settings are read here.
-            Dim MarginX As Single = PreparePrintDocument.DefaultPageSettings.PrintableArea.X + 1
-            Dim MarginY As Single = PreparePrintDocument.DefaultPageSettings.PrintableArea.Y + 10
             Dim MarginW As Single = PreparePrintDocument.DefaultPageSettings.PrintableArea.Width
-            Dim MarginH As Single = PreparePrintDocument.DefaultPageSettings.PrintableArea.Height
             Dim text_font As Font = New System.Drawing.Font("Tahoma", 8)
-            Dim black_brush As SolidBrush = New System.Drawing.SolidBrush(Color.Black)
-            Dim black_pen As Pen = New System.Drawing.Pen(Color.Black)
-            'Create Crop area to use
-            Dim f_pen As Pen = New System.Drawing.Pen(Color.CornflowerBlue)
             Dim p As Point
             p = GeckoFX.Bounds.Location() 'Start point
             Dim Print_Area_Bmp As New Bitmap(GeckoFX.Bounds.Width, GeckoFX.Bounds.Height)
             'Copy the image.
             PrintPre = Graphics.FromImage(Print_Area_Bmp)
-            Dim printX As Integer
-            Dim printY As Integer
-            printX = p.X
-            printY = p.Y
             ' This copies pixels from the screen, not from the page. Whatever covers GeckoFX at
             ' that spot is printed, which is why Print_Preview makes GeckoFX TopMost first. The
             ' offsets 6 and 73 skip the window border and the strips above the page.
-            PrintPre.CopyFromScreen(printX + 6, printY + 73, 0, 0, Print_Area_Bmp.Size)
+            PrintPre.CopyFromScreen(p.X + 6, p.Y + 73, 0, 0, Print_Area_Bmp.Size)
             ' Temp.png in the startup folder is overwritten on every page printed and then read
             ' back.
             Print_Area_Bmp.Save(Application.StartupPath & "\Temp.png")

@@ -19,7 +19,7 @@ Namespace My
                 Gecko.Xpcom.Alloc(IntPtr.Zero)
                 Gecko.Xpcom.AssertCorrectThread()
 
-                Dim _loginmanager = Gecko.Xpcom.CreateInstance(Of nsILoginManager)("@mozilla.org/login-manager;1")
+                Gecko.Xpcom.CreateInstance(Of nsILoginManager)("@mozilla.org/login-manager;1")
 
                 LOAD_PROFILE_("default.profile")
                 Gecko.GeckoPreferences.User("gfx.font_rendering.graphite.enabled") = True
