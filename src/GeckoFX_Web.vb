@@ -97,7 +97,7 @@ Public Class GeckoFX_Web
         ForwardHistory = False
         ' The document element is taken before the Try, so the Finally block writes into the page
         ' shown when Clear History was chosen.
-        Dim Dispose As GeckoHtmlElement = GeckoWebBrowser1.DomDocument.DocumentElement
+        Dim elem As GeckoHtmlElement = GeckoWebBrowser1.DomDocument.DocumentElement
         Try
             If GeckoWebBrowser1.History.Count > 0 Then
                 'Purge if only history is > 0
@@ -114,7 +114,7 @@ Public Class GeckoFX_Web
         Finally
             ' This runs whether or not anything was purged, and even after an exception. It always
             ' replaces the current page with this message and calls DELETE_CACHE.
-            Dispose.InnerHtml = "<BR> History Cleared Cleared...<BR><BR> -GeckoFox <BR>"
+            elem.InnerHtml = "<BR> History Cleared Cleared...<BR><BR> -GeckoFox <BR>"
             Call DELETE_CACHE(False)
             GeckoFX.TabControl1.TabPages.Item(Me).Icon = My.Resources.Doc
         End Try
@@ -352,17 +352,17 @@ Public Class GeckoFX_Web
     End Sub
     'Select local HTML file
     Private Sub ToolStripMenuItem3_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem3.Click
-        Dim odd As New OpenFileDialog
+        Dim ofd As New OpenFileDialog
         Try
-            odd.Filter = _
+            ofd.Filter = _
                 "HTML Files (*.htm)|*.htm|HTML Files (*.html)|*.html|TextFiles(*.txt)|*.txt|Gif Files (*.gif)|*.gif|JPEG Files (*.jpg)|*.jpeg|PNG Files (*.png)|*.png|Art Files (*.art)|*.art|AU Fles (*.au)|*.au|AIFF Files (*.aif|*.aiff|XBM Files (*.xbm)|*.xbm|All Files (*.*)|*.*"
-            odd.Title = " Open File "
-            odd.ShowDialog()
+            ofd.Title = " Open File "
+            ofd.ShowDialog()
 
             ' Comparing with Nothing compares with "". Cancelling leaves FileName empty, so
             ' nothing is loaded.
-            If odd.FileName > Nothing Then
-                GeckoWebBrowser1.Navigate(odd.FileName, GeckoLoadFlags.FromExternal)
+            If ofd.FileName > Nothing Then
+                GeckoWebBrowser1.Navigate(ofd.FileName, GeckoLoadFlags.FromExternal)
             End If
         Catch ex As Exception
             Throw New Exception(ex.Message)
@@ -879,9 +879,9 @@ Public Class GeckoFX_Web
     ''' Every call returns a new document with its own PrintPage handler.
     ''' </summary>
     Private Function PreparePrintDocument() As System.Drawing.Printing.PrintDocument
-        Dim KBD As New System.Drawing.Printing.PrintDocument()
-        AddHandler KBD.PrintPage, AddressOf Print_PrintPage
-        Return KBD
+        Dim pd As New System.Drawing.Printing.PrintDocument()
+        AddHandler pd.PrintPage, AddressOf Print_PrintPage
+        Return pd
     End Function
 
     ''' <summary>

@@ -463,7 +463,7 @@ Module Module1
                                               t As ToolStripComboBox) As Boolean
 
         Dim Cnt As Integer
-        Dim MH() As String
+        Dim HOST_PARTS() As String
         Dim OFFS As Integer
 
         '  http://[FORGE.ADOBE]/community/hooray-for-everything 
@@ -471,16 +471,16 @@ Module Module1
 
         If Not String.IsNullOrEmpty(url_domain) Then
 
-            MH = url_domain.Split("."c)
+            HOST_PARTS = url_domain.Split("."c)
 
-            If MH.Length > 2 Then
-                DomainPart = UCase(Left(MH(1), 1)) & Mid(MH(1), 2, Len(MH(1)) - 1)
+            If HOST_PARTS.Length > 2 Then
+                DomainPart = UCase(Left(HOST_PARTS(1), 1)) & Mid(HOST_PARTS(1), 2, Len(HOST_PARTS(1)) - 1)
             Else
 
-                If LCase(MH(0)).Contains(LCase("www")) Then
-                    DomainPart = UCase(Left(MH(1), 1)) & Mid(MH(1), 2, Len(MH(1)) - 1)
+                If LCase(HOST_PARTS(0)).Contains(LCase("www")) Then
+                    DomainPart = UCase(Left(HOST_PARTS(1), 1)) & Mid(HOST_PARTS(1), 2, Len(HOST_PARTS(1)) - 1)
                 Else
-                    DomainPart = UCase(Left(MH(0), 1)) & Mid(MH(0), 2, Len(MH(0)) - 1)
+                    DomainPart = UCase(Left(HOST_PARTS(0), 1)) & Mid(HOST_PARTS(0), 2, Len(HOST_PARTS(0)) - 1)
 
                 End If
 
@@ -672,7 +672,7 @@ Module Module1
                     ByVal Browser As GeckoWebBrowser)
 
 
-        Dim GG As String = String.Empty
+        Dim VIEWER_URL As String = String.Empty
 
         Browser.Stop()
 
@@ -691,7 +691,7 @@ Module Module1
                                  ExTent = ".XPS" OrElse
                                  ExTent = ".PDF" Then
 
-            GG = GOOGLE_VIEWER & n_URL
+            VIEWER_URL = GOOGLE_VIEWER & n_URL
 
         Else
 
@@ -701,21 +701,21 @@ Module Module1
                 ExTentA = ".PPTX" OrElse
                 ExTentA = ".DOCX" Then
 
-                GG = GOOGLE_VIEWER & n_URL
+                VIEWER_URL = GOOGLE_VIEWER & n_URL
             Else
 
                 Dim ExTent2 As String = Right(n_URL.ToUpper(), 3)
                 If ExTent2 = ".AI" OrElse
                          ExTent2 = ".PS" Then
-                    GG = GOOGLE_VIEWER & n_URL
+                    VIEWER_URL = GOOGLE_VIEWER & n_URL
                 End If
 
             End If
 
         End If
 
-        ' GG stays empty when no extension matched, so only document URLs get a viewer address.
-        Browser.Navigate(GG, GeckoLoadFlags.StopContent)
+        ' VIEWER_URL stays empty when no extension matched, so only document URLs get a viewer address.
+        Browser.Navigate(VIEWER_URL, GeckoLoadFlags.StopContent)
 
     End Sub
 
