@@ -422,9 +422,9 @@ Public Class GeckoFX_Web
             ' An Integer compared with Nothing compares with 0. So 0 means Google and any other
             ' value means Bing. For example, "vb net" becomes q=vb%20net.
             If SEARCH_ENGINE = Nothing Then
-                url = "https://www.google.com/search?geckoFox&q=" & Uri.EscapeDataString(url)
+                url = G_SEARCH & Uri.EscapeDataString(url)
             Else
-                url = "http://www.bing.com/search?q=" & Uri.EscapeDataString(url)
+                url = B_SEARCH & Uri.EscapeDataString(url)
             End If
             ' The current load is stopped before the search starts, and the address box shows the
             ' search URL.

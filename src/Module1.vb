@@ -254,7 +254,7 @@ Module Module1
             Box.Select(i - 1, 1)
 
             ' A line feed adds "<br>" and is then appended as the character itself.
-            If Box.Text.Substring(i - 1, 1) = Convert.ToChar(10) Then
+            If Box.Text.Substring(i - 1, 1) = vbLf Then
                 htmlOut &= "<br>"
             End If
 
