@@ -361,8 +361,6 @@ Module Module1
 
         ' CLEAN FILE EXT
 
-        Dim LOADER As String = ""
-
         Try
 
             ' 3 
