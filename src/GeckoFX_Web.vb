@@ -610,20 +610,16 @@ Public Class GeckoFX_Web
 
     Private Sub GeckoSecurity(sender As Object, e As Object)
         Try
-            If ToolStripComboBox1.Text.StartsWith("https://") And GeckoWebBrowser1.SecurityState = GeckoSecurityState.Secure Then
-                TSecurity.Image = My.Resources.Safe
-            Else
-                Select Case GeckoWebBrowser1.SecurityState
-                    Case GeckoSecurityState.Broken
-                        TSecurity.Image = My.Resources.Unsafe 'Unsafe
-                    Case GeckoSecurityState.Insecure
-                        TSecurity.Image = My.Resources.Balance 'Weak Security
-                    Case GeckoSecurityState.Secure
-                        TSecurity.Image = My.Resources.Safe 'Safe
-                    Case Else
-                        TSecurity.Image = My.Resources.Unknown 'Unknown
-                End Select
-            End If
+            Select Case GeckoWebBrowser1.SecurityState
+                Case GeckoSecurityState.Broken
+                    TSecurity.Image = My.Resources.Unsafe 'Unsafe
+                Case GeckoSecurityState.Insecure
+                    TSecurity.Image = My.Resources.Balance 'Weak Security
+                Case GeckoSecurityState.Secure
+                    TSecurity.Image = My.Resources.Safe 'Safe
+                Case Else
+                    TSecurity.Image = My.Resources.Unknown 'Unknown
+            End Select
         Catch ex As Exception
 
         End Try
